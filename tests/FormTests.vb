@@ -10,13 +10,19 @@ Public Class FormTests
 
     Public Sub New()
         program.SetApartmentState(Threading.ApartmentState.STA)
+        program.IsBackground = True
         program.Start()
         window = WaitFor(Function() Application.OpenForms.OfType(Of FWU.f_main).FirstOrDefault())
     End Sub
 
+    ' Closes the program, and first the dialog or message box that a failed test left open.
     Public Sub Dispose() Implements IDisposable.Dispose
-        window.Invoke(Sub() window.Close())
-        program.Join()
+        For attempt As Integer = 1 To 10
+            If program.Join(0) Then Exit For
+            Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault()
+            If top IsNot Nothing Then top.BeginInvoke(Sub() top.Close())
+            program.Join(1000)
+        Next
         IO.Directory.Delete(folder, True)
     End Sub
 
@@ -46,9 +52,14 @@ Public Class FormTests
         Dim dialog As Form = Click("btn_selFile")
         Assert.Contains(dialog.Controls.Cast(Of Control)(), Function(c) c.Text = IO.Path.GetFileName(Application.StartupPath))
         Answer(dialog, "Cancel")
-        window.Invoke(Sub() Assert.Equal("", Find("tb_path").Text))
 
+        ' The dialog opens again only once the click before has ended.
         dialog = Click("btn_selFile")
+        window.Invoke(
+            Sub()
+                Assert.Equal("", Find("tb_path").Text)
+                Assert.DoesNotContain("/dev/ttyACM0", Find("tb_cmd").Text)
+            End Sub)
         dialog.Invoke(Sub() dialog.ActiveControl.Text = file)
         Answer(dialog, "Open")
         WaitFor(Function() If(window.Invoke(Function() Find("tb_cmd").Text.Contains(file)), window, Nothing))
