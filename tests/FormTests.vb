@@ -6,6 +6,7 @@ Public Class FormTests
     Private ReadOnly texts As New Resources.ResourceManager("FWU.Resource", GetType(FWU.f_main).Assembly)
     Private ReadOnly program As New Threading.Thread(Sub() GetType(FWU.f_main).Assembly.EntryPoint.Invoke(Nothing, {New String() {}}))
     Private ReadOnly window As Form
+    Private ReadOnly shown As New List(Of Form)
     Private ReadOnly folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
 
     Public Sub New()
@@ -132,17 +133,21 @@ Public Class FormTests
     End Function
 
     ' Clicks a button of the window, once a modal form before has let go of it, and returns the
-    ' modal form that the click opens.
+    ' modal form that the click opens. The file dialog is one form shown again, and Mono at times
+    ' drops it from Application.OpenForms when its earlier window is destroyed, so the forms
+    ' shown before are looked at too.
     Private Function Click(button As String) As Form
         WaitFor(Function() If(window.Invoke(Function() Find(button).CanSelect), window, Nothing))
         window.BeginInvoke(Sub() CType(Find(button), Button).PerformClick())
-        Return WaitFor(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot window))
+        Dim modal As Form = WaitFor(Function() Application.OpenForms.Cast(Of Form)().Concat(shown).FirstOrDefault(Function(f) f IsNot window AndAlso f.Visible AndAlso f.IsHandleCreated))
+        shown.Add(modal)
+        Return modal
     End Function
 
-    ' Clicks a button of a modal form and waits until the form is gone.
+    ' Clicks a button of a modal form and waits until the form is hidden.
     Private Sub Answer(modal As Form, button As String)
         modal.Invoke(Sub() modal.Controls.OfType(Of Button)().First(Function(b) b.Text = button).PerformClick())
-        WaitFor(Function() If(Application.OpenForms.Cast(Of Form)().Contains(modal), Nothing, modal))
+        WaitFor(Function() If(modal.Visible, Nothing, modal))
     End Sub
 
     Private Shared Function WaitFor(Of T As Class)(find As Func(Of T)) As T
