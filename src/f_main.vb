@@ -79,6 +79,8 @@ Public Class f_main
         ' Cleared so that text from an earlier run cannot count as success.
         strOut = ""
         p.Start()
+        ' Off until avrdude has ended, so that DoEvents below cannot start a second write.
+        btn_write.Enabled = False
 
         Do
             ' ReadLine returns Nothing once the process closes its error stream.
@@ -101,6 +103,7 @@ Public Class f_main
         Loop
         p.WaitForExit()
         p.Close()
+        btn_write.Enabled = True
 
         ' Success needs both words somewhere in the captured log.
         If strOut.IndexOf("verified") <> -1 And strOut.IndexOf("100%") <> -1 Then

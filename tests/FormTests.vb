@@ -78,6 +78,12 @@ Public Class FormTests
         Dim socat As Process = Process.Start("socat", "pty,link=" & port & ",raw,echo=0 EXEC:""mono " & board & """")
         Try
             WaitFor(Function() If(IO.File.Exists(port), port, Nothing))
+            ' Write is clicked again once, when the log shows the first line of the write.
+            Dim again As Boolean = True
+            window.Invoke(Sub() AddHandler Find("tb_console").TextChanged,
+                              Sub()
+                                  If again Then again = False : CType(Find("btn_write"), Button).PerformClick()
+                              End Sub)
             Dim result As Form = Write(port, HexFile())
             Assert.Equal(texts.GetString("res_OK"), Message(result))
             window.Invoke(Sub() Assert.Contains("bytes of flash verified", Find("tb_console").Text))
