@@ -78,14 +78,21 @@ Public Class FormTests
         Dim socat As Process = Process.Start("socat", "pty,link=" & port & ",raw,echo=0 EXEC:""mono " & board & """")
         Try
             WaitFor(Function() If(IO.File.Exists(port), port, Nothing))
-            ' Write is clicked again once, when the log shows the first line of the write.
-            Dim again As Boolean = True
+            ' Write is clicked again when the log shows the first line of the write; that click
+            ' starts no second write, so no log text comes while it runs.
+            Dim again As Boolean = True, clicking As Boolean = False, secondWrite As Boolean = False
             window.Invoke(Sub() AddHandler Find("tb_console").TextChanged,
                               Sub()
-                                  If again Then again = False : CType(Find("btn_write"), Button).PerformClick()
+                                  secondWrite = secondWrite OrElse clicking
+                                  If Not again Then Return
+                                  again = False
+                                  clicking = True
+                                  CType(Find("btn_write"), Button).PerformClick()
+                                  clicking = False
                               End Sub)
             Dim result As Form = Write(port, HexFile())
             Assert.Equal(texts.GetString("res_OK"), Message(result))
+            Assert.False(secondWrite)
             window.Invoke(Sub() Assert.Contains("bytes of flash verified", Find("tb_console").Text))
         Finally
             socat.Kill()
@@ -150,10 +157,12 @@ Public Class FormTests
         Return modal
     End Function
 
-    ' Clicks a button of a modal form and waits until the form is hidden.
+    ' Clicks a button of a modal form and waits until ShowDialog has ended and destroyed the form's
+    ' window: Mono hides the form while its modal loop still runs, and a window closed then
+    ' leaves the program running.
     Private Sub Answer(modal As Form, button As String)
         modal.Invoke(Sub() modal.Controls.OfType(Of Button)().First(Function(b) b.Text = button).PerformClick())
-        WaitFor(Function() If(modal.Visible, Nothing, modal))
+        WaitFor(Function() If(modal.IsHandleCreated, Nothing, modal))
     End Sub
 
     Private Shared Function WaitFor(Of T As Class)(find As Func(Of T)) As T
