@@ -26,12 +26,10 @@ Public Class f_main
         cb_com.SelectedIndex = 0
 
         'コマンドライン引数
-        Dim tmp As String = "-c arduino -p m328p -P " & cb_com.Text & " -b 57600 -U flash:w:""" & tb_path.Text & """:a"
-        tb_cmd.Text = tmp
+        tb_cmd.Text = "-c arduino -p m328p -P " & cb_com.Text & " -b 57600 -U flash:w:""" & tb_path.Text & """:a"
     End Sub
 
     Private Sub btn_selFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_selFile.Click
-        Dim arg As String
         ofd_hex.InitialDirectory = Application.StartupPath
         If ofd_hex.ShowDialog() = DialogResult.Cancel Then
             Exit Sub
@@ -40,8 +38,7 @@ Public Class f_main
         tb_path.Text = ofd_hex.FileName
 
         'コマンドライン引数
-        arg = "-c arduino -p m328p -P " & cb_com.Text & " -b 57600 -U flash:w:""" & tb_path.Text & """:a"
-        tb_cmd.Text = arg
+        tb_cmd.Text = "-c arduino -p m328p -P " & cb_com.Text & " -b 57600 -U flash:w:""" & tb_path.Text & """:a"
 
     End Sub
 
