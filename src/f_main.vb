@@ -5,7 +5,7 @@ Public Class f_main
 
     Private Sub f_main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ports() As String
-        Dim buf As Integer
+        Dim i As Integer
 
         '言語設定
         GroupBox1.Text = My.Resources.Resource.gb_title
@@ -17,8 +17,8 @@ Public Class f_main
         'COM表示
         ports = IO.Ports.SerialPort.GetPortNames
         cb_com.Items.Add(My.Resources.Resource.comNon)
-        For buf = 0 To ports.Length - 1
-            cb_com.Items.Add(ports(buf))
+        For i = 0 To ports.Length - 1
+            cb_com.Items.Add(ports(i))
         Next
         cb_com.EndUpdate()
         ' Index 0 is always the placeholder added above, so no port counts as chosen until the
@@ -44,7 +44,7 @@ Public Class f_main
 
     Private Sub btn_write_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_write.Click
         Dim arg As String
-        Dim strOuts As String
+        Dim strLine As String
         '未選択チェック
         If cb_com.Text = My.Resources.Resource.comNon Then
             MessageBox.Show(My.Resources.Resource.nonSelCom, "error", MessageBoxButtons.OK)
@@ -81,14 +81,14 @@ Public Class f_main
 
         Do
             ' ReadLine returns Nothing once the process closes its error stream.
-            strOuts = p.StandardError.ReadLine
-            If strOuts Is Nothing Then
+            strLine = p.StandardError.ReadLine
+            If strLine Is Nothing Then
                 Exit Do
             End If
-            strOuts = strOuts & vbCrLf
-            strOut = strOut & strOuts & vbCrLf
+            strLine = strLine & vbCrLf
+            strOut = strOut & strLine & vbCrLf
 
-            tb_console.AppendText(strOuts)
+            tb_console.AppendText(strLine)
 
             ' Reading stops at the first line containing this word, and WaitForExit then waits for
             ' the process to end.
